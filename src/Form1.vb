@@ -69,15 +69,15 @@ Public Class Form1
 
     Private Sub SubImagenAleatorio()
         Try
-            Dim ArchivosFotografias = My.Computer.FileSystem.GetFiles(My.Computer.FileSystem.SpecialDirectories.MyPictures)
+            Dim ArchivosFotografias = My.Computer.FileSystem.GetFiles(My.Computer.FileSystem.SpecialDirectories.MyPictures, FileIO.SearchOption.SearchTopLevelOnly, "*.jpg", "*.JPG")
             Randomize(Date.Now.Millisecond)
             Me.Height = 200
             Me.Width = 200
             PictureBox1.SizeMode = PictureBoxSizeMode.AutoSize
             PictureBox1.Visible = False
             ' Rnd() is in [0,1), so the index runs from 0 to Count-1. With 250 files and Rnd 0.5
-            ' it is 125. An empty folder or a non-image file throws here and is reported by the
-            ' Catch.
+            ' it is 125. A folder with no JPG or a JPG that is not an image throws here and is
+            ' reported by the Catch.
             PictureBox1.Image = Image.FromFile(ArchivosFotografias.ElementAt(CInt(Int(Rnd() * 1000 * (ArchivosFotografias.Count / 1000)))))
             PictureBox1.Visible = True
         Catch ex As Exception

@@ -20,15 +20,16 @@ Public Class PruebasForm1
     End Function 'CarpetaImagenes
 
     ' Al primer tic del reloj, ya dentro del bucle de la ventana o del diálogo modal, actúa sobre
-    ' la última ventana abierta.
-    Private Shared Sub AlAbrirse(ByVal Accion As Action(Of Form))
+    ' la última ventana abierta. Devuelve el reloj, que se desecha si no se abre ninguna.
+    Private Shared Function AlAbrirse(ByVal Accion As Action(Of Form)) As Timer
         Dim Reloj As New Timer With {.Interval = 200}
         AddHandler Reloj.Tick, Sub()
                                    Reloj.Dispose()
                                    Accion(Application.OpenForms(Application.OpenForms.Count - 1))
                                End Sub
         Reloj.Start()
-    End Sub 'AlAbrirse
+        Return Reloj
+    End Function 'AlAbrirse
 
     ' Levanta un evento de la ventana o de un control por su método protegido On...
     Private Shared Sub Levantar(ByVal Control As Control, ByVal Metodo As String, ByVal Argumentos As EventArgs)
@@ -77,8 +78,14 @@ Public Class PruebasForm1
             CarpetaImagenes(New Size(240, 160))
             Clic(Vista.PictureBox1, MouseButtons.Left)
             ComprobarCentrada(Vista.PictureBox1.Image, Vista.Bounds, New Size(240, 160))
-            CarpetaImagenes(New Size(320, 180))
+            ' Los archivos que no son imágenes, como los .xmp que acompañan a las fotos, no se eligen.
+            Dim Carpeta As String = CarpetaImagenes(New Size(320, 180))
+            For Numero As Integer = 1 To 50
+                File.WriteAllText(Path.Combine(Carpeta, Numero & ".xmp"), "<x:xmpmeta/>")
+            Next
+            Dim Reloj As Timer = AlAbrirse(Sub(Dialogo) Pulsar(Dialogo, "OK"))
             Clic(Vista, MouseButtons.Left)
+            Reloj.Dispose()
             ComprobarCentrada(Vista.PictureBox1.Image, Vista.Bounds, New Size(320, 180))
         End Using
     End Sub 'ClicIzquierdoMuestraOtraImagenAleatoria
