@@ -77,11 +77,12 @@ Public Class Form1
             PictureBox1.Visible = False
             ' Rnd() is in [0,1), so the index runs from 0 to Count-1. With 250 files and Rnd 0.5
             ' it is 125. A folder with no JPG or a JPG that is not an image throws here and is
-            ' reported by the Catch.
+            ' reported by the Catch, which shows the previous picture again.
             PictureBox1.Image = Image.FromFile(ArchivosFotografias.ElementAt(CInt(Int(Rnd() * 1000 * (ArchivosFotografias.Count / 1000)))))
             PictureBox1.Visible = True
         Catch ex As Exception
             MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            PictureBox1.Visible = True
         End Try
     End Sub ' SubImagenAleatorio
 
