@@ -14,7 +14,9 @@ Public Class Form1
                 .ShowDialog()
 
                 If .FileName <> "" Then
+                    Dim ImagenAnterior = PictureBox1.Image
                     PictureBox1.Image = Image.FromFile(.FileName)
+                    If ImagenAnterior IsNot Nothing Then ImagenAnterior.Dispose()
                     SubUbicarImagenMonitor()
                 End If
             End With ' OpenFileDialog1
@@ -78,7 +80,9 @@ Public Class Form1
             ' Rnd() is in [0,1), so the index runs from 0 to Count-1. With 250 files and Rnd 0.5
             ' it is 125. A folder with no JPG or a JPG that is not an image throws here and is
             ' reported by the Catch, which shows the previous picture again.
+            Dim ImagenAnterior = PictureBox1.Image
             PictureBox1.Image = Image.FromFile(ArchivosFotografias.ElementAt(CInt(Int(Rnd() * 1000 * (ArchivosFotografias.Count / 1000)))))
+            If ImagenAnterior IsNot Nothing Then ImagenAnterior.Dispose()
             PictureBox1.Visible = True
         Catch ex As Exception
             MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
