@@ -17,6 +17,8 @@ Public Class Form1
                     Dim ImagenAnterior = PictureBox1.Image
                     PictureBox1.Image = Image.FromFile(.FileName)
                     If ImagenAnterior IsNot Nothing Then ImagenAnterior.Dispose()
+                    ' The size of the new image, not that of a stretched one, decides its placement.
+                    PictureBox1.SizeMode = PictureBoxSizeMode.AutoSize
                     SubUbicarImagenMonitor()
                 End If
             End With ' OpenFileDialog1

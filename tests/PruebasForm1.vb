@@ -92,8 +92,10 @@ Public Class PruebasForm1
 
     <Fact>
     Public Sub DobleClicAbreElJPGElegidoYCanceladoNoCambiaNada()
-        Dim Elegida As String = Path.Combine(CarpetaImagenes(New Size(240, 160)), "240x160.jpg")
-        CarpetaImagenes(New Size(300, 200))
+        ' Tras una imagen estirada, la elegida, tan ancha como la pantalla, también se estira.
+        Dim Ancho As Integer = Screen.PrimaryScreen.Bounds.Width
+        Dim Elegida As String = Path.Combine(CarpetaImagenes(New Size(Ancho, 120)), Ancho & "x120.jpg")
+        CarpetaImagenes(New Size(Ancho, 100))
         Using Vista As New Form1
             Vista.Show()
             Dim Titulo As String = Nothing
@@ -105,7 +107,8 @@ Public Class PruebasForm1
             Levantar(Vista, "OnDoubleClick", EventArgs.Empty)
             Assert.Equal("Imagen ", Titulo)
             Assert.Equal("Archivo de imagen JPG|*.jpg", Vista.OpenFileDialog1.Filter)
-            ComprobarCentrada(Vista.PictureBox1.Image, Vista.Bounds, New Size(240, 160))
+            Assert.Equal(New Size(Ancho, 120), Vista.PictureBox1.Image.Size)
+            Assert.Equal(New Size(200, 200), Vista.Size)
 
             Dim Anterior As Image = Vista.PictureBox1.Image
             AlAbrirse(Sub(Dialogo) Pulsar(Dialogo, "Cancel"))
