@@ -8,7 +8,7 @@ Public Class Form1
                 .Title = "Imagen "
                 ' Cleared so a cancelled dialog leaves FileName empty and nothing loads.
                 .FileName = ""
-                .DefaultExt = "jgp"
+                .DefaultExt = "jpg"
                 .Filter = "Archivo de imagen JPG|*.jpg"
 
                 .ShowDialog()
