@@ -83,7 +83,7 @@ Public Class Form1
             ' it is 125. A folder with no JPG or a JPG that is not an image throws here and is
             ' reported by the Catch, which shows the previous picture again.
             Dim ImagenAnterior = PictureBox1.Image
-            PictureBox1.Image = Image.FromFile(ArchivosFotografias.ElementAt(CInt(Int(Rnd() * 1000 * (ArchivosFotografias.Count / 1000)))))
+            PictureBox1.Image = Image.FromFile(ArchivosFotografias.ElementAt(CInt(Int(Rnd() * ArchivosFotografias.Count))))
             If ImagenAnterior IsNot Nothing Then ImagenAnterior.Dispose()
             PictureBox1.Visible = True
         Catch ex As Exception
